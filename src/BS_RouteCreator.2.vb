@@ -1,0 +1,29 @@
+Imports GTA
+Imports GTA.Math
+
+Partial Public Class BS_RouteCreator
+    Inherits Script
+
+    ''' <summary>
+    ''' Keyed by the neighborhood string from World.GetZoneName, not the region label; names with no
+    ''' entry show as Unknown District.
+    ''' </summary>
+    Private Shared ReadOnly NeighborhoodToDistrict As Dictionary(Of String, String)
+
+    Public Shared Function GetPlayerLocationString() As String
+        Dim pos As Vector3 = Game.Player.Character.Position
+        Dim street As String = World.GetStreetName(pos)
+        Dim neighborhood As String = World.GetZoneName(pos)
+        Dim regionLabel As String = World.GetZoneNameLabel(pos)
+
+        ' Get district from map, fallback to unknown
+        Dim district As String = If(NeighborhoodToDistrict.ContainsKey(neighborhood), NeighborhoodToDistrict(neighborhood), "Unknown District")
+
+        ' The street line has no prefix, and all four lines are joined with vbCrLf.
+        Dim result As String = street
+        result = result & vbCrLf & "Neighborhood: " & neighborhood
+        result = result & vbCrLf & "District: " & district
+        result = result & vbCrLf & "Region: " & regionLabel
+        Return result
+    End Function
+End Class
