@@ -19,8 +19,6 @@ Partial Public Class BS_RouteCreator
     Public AllBlips As List(Of Blip)
     Public AddedStationsBlips As List(Of Blip)
     Public NearbyStationsBlips As List(Of Blip)
-    Public GameDirectory As String
-    Public PlayerWasOnFoot As Boolean
 
     ''' <summary>
     ''' Every menu shares this handler. Items are told apart by their displayed text, so renaming a

@@ -9,8 +9,6 @@ Partial Public Class BS_RouteCreator
     Public _menuPool As NativeUI.MenuPool
     Public LSTCar As Vehicle
     Public Rect As UIRectangle
-    Public GameDirectory As String
-    Public PlayerWasOnFoot As Boolean
 
     Public Sub MenusProcessor()
         If Entity.Exists(LSTCar) Then
