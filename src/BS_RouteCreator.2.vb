@@ -26,4 +26,18 @@ Partial Public Class BS_RouteCreator
         result = result & vbCrLf & "Region: " & regionLabel
         Return result
     End Function
+
+    ''' <summary>
+    ''' The name of the field that holds this position, as the route file refers to stops: an installed
+    ''' stop such as BJSmith1, or the CustomStationN slot of a new stop. The first Vector3 field in
+    ''' declaration order whose value equals the position is taken.
+    ''' </summary>
+    Public Function StationVariableName(ByVal station As Vector3) As String
+        For Each field As Reflection.FieldInfo In GetType(BS_RouteCreator).GetFields().OrderBy(Function(f) f.MetadataToken)
+            If field.FieldType Is GetType(Vector3) AndAlso CType(field.GetValue(Me), Vector3) = station Then
+                Return field.Name
+            End If
+        Next
+        Return Nothing
+    End Function
 End Class
