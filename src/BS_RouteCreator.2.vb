@@ -40,4 +40,13 @@ Partial Public Class BS_RouteCreator
         Next
         Return Nothing
     End Function
+
+    ''' <summary>
+    ''' The readable name of a stop, from the name of its field: words split where a capital starts a
+    ''' new word and the trailing number dropped, so BJSmith1 reads "BJ Smith".
+    ''' </summary>
+    Public Function StationName(ByVal station As Vector3) As String
+        Dim name As String = StationVariableName(station).TrimEnd("0123456789".ToCharArray())
+        Return System.Text.RegularExpressions.Regex.Replace(name, "(?<=[a-z])(?=[A-Z])|(?<=[A-Z])(?=[A-Z][a-z])", " ")
+    End Function
 End Class
