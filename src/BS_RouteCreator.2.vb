@@ -8,7 +8,52 @@ Partial Public Class BS_RouteCreator
     ''' Keyed by the neighborhood string from World.GetZoneName, not the region label; names with no
     ''' entry show as Unknown District.
     ''' </summary>
-    Private Shared ReadOnly NeighborhoodToDistrict As Dictionary(Of String, String)
+    Private Shared ReadOnly NeighborhoodToDistrict As New Dictionary(Of String, String) From {
+        {"Downtown", "Downtown Los Santos"},
+        {"Pillbox Hill", "Downtown Los Santos"},
+        {"Mission Row", "Downtown Los Santos"},
+        {"Legion Square", "Downtown Los Santos"},
+        {"Textile City", "Downtown Los Santos"},
+        {"Strawberry", "South Los Santos"},
+        {"Davis", "South Los Santos"},
+        {"Chamberlain Hills", "South Los Santos"},
+        {"Rancho", "South Los Santos"},
+        {"Maze Bank Arena", "South Los Santos"},
+        {"La Mesa", "East Los Santos"},
+        {"Murrieta Heights", "East Los Santos"},
+        {"El Burro Heights", "East Los Santos"},
+        {"Cypress Flats", "East Los Santos"},
+        {"Alta", "Vinewood"},
+        {"Hawick", "Vinewood"},
+        {"Downtown Vinewood", "Vinewood"},
+        {"West Vinewood", "Vinewood"},
+        {"East Vinewood", "Vinewood"},
+        {"Vinewood", "Vinewood"},
+        {"Mirror Park", "Vinewood"},
+        {"Vinewood Hills", "Vinewood"},
+        {"Burton", "West Los Santos"},
+        {"Rockford Hills", "West Los Santos"},
+        {"Richman", "West Los Santos"},
+        {"Richman Glen", "West Los Santos"},
+        {"Morningwood", "West Los Santos"},
+        {"GWC and Golfing Society", "West Los Santos"},
+        {"Del Perro", "West Los Santos"},
+        {"Pacific Bluffs", "West Los Santos"},
+        {"Vespucci", "Vespucci"},
+        {"Vespucci Canals", "Vespucci"},
+        {"Vespucci Beach", "Vespucci"},
+        {"Del Perro Beach", "Vespucci"},
+        {"Little Seoul", "Vespucci"},
+        {"La Puerta", "Vespucci"},
+        {"Puerto Del Sol", "Vespucci"},
+        {"Los Santos International Airport", "Port of Los Santos"},
+        {"Terminal", "Port of Los Santos"},
+        {"Elysian Island", "Port of Los Santos"},
+        {"Banning", "Port of Los Santos"},
+        {"Banham Canyon", "Los Santos County"},
+        {"Chumash", "Los Santos County"},
+        {"Fort Zancudo", "Blaine County"}
+    }
 
     Public Shared Function GetPlayerLocationString() As String
         Dim pos As Vector3 = Game.Player.Character.Position
