@@ -324,36 +324,38 @@ Partial Public Class BS_RouteCreator
                 NextStationIndex = NextStationIndex + 1
                 NextCustomStationIndex = NextCustomStationIndex + 1
             End If
-            Dim b As Blip = World.CreateBlip(AddedStations.Last)
-            b.Scale = 1.0
-            If TerminalsAdded = 0 Then
-                If NextStationIndex - 1 = 0 Then
-                    b.Color = CType(69, BlipColor)
-                Else
-                    b.Color = CType(46, BlipColor)
-                End If
+            If IsAddingCustomStation Or selectedStation <> New Vector3(0, 0, 0) Then
+                Dim b As Blip = World.CreateBlip(AddedStations.Last)
+                b.Scale = 1.0
+                If TerminalsAdded = 0 Then
+                    If NextStationIndex - 1 = 0 Then
+                        b.Color = CType(69, BlipColor)
+                    Else
+                        b.Color = CType(46, BlipColor)
+                    End If
 
-            ElseIf TerminalsAdded = 1 Then
-                If NextStationIndex - 1 = TerminalStationIndex1 + 1 Then
-                    b.Color = CType(69, BlipColor)
-                Else
-                    b.Color = CType(46, BlipColor)
-                End If
+                ElseIf TerminalsAdded = 1 Then
+                    If NextStationIndex - 1 = TerminalStationIndex1 + 1 Then
+                        b.Color = CType(69, BlipColor)
+                    Else
+                        b.Color = CType(46, BlipColor)
+                    End If
 
-            End If
-            If AddedStationsBlips IsNot Nothing Then
-                AddedStationsBlips.Add(b)
-            Else
-                AddedStationsBlips = New List(Of Blip) From {
-                    b
-                }
-            End If
-            If AllBlips IsNot Nothing Then
-                AllBlips.Add(b)
-            Else
-                AllBlips = New List(Of Blip) From {
-                    b
-                }
+                End If
+                If AddedStationsBlips IsNot Nothing Then
+                    AddedStationsBlips.Add(b)
+                Else
+                    AddedStationsBlips = New List(Of Blip) From {
+                        b
+                    }
+                End If
+                If AllBlips IsNot Nothing Then
+                    AllBlips.Add(b)
+                Else
+                    AllBlips = New List(Of Blip) From {
+                        b
+                    }
+                End If
             End If
 
             EditMenu.Visible = True
@@ -420,38 +422,40 @@ Partial Public Class BS_RouteCreator
                 NextCustomStationIndex = NextCustomStationIndex + 1
             End If
 
-            If TerminalsAdded = 0 Then
-                ' After the increment, NextStationIndex - 1 is the index of the stop just added.
-                ' The first terminal returns to the edit menu, and the second goes straight to the
-                ' finishing menu because the route can then be saved.
-                TerminalStationIndex1 = NextStationIndex - 1
-                TerminalsAdded = 1
-                EditMenu.Visible = True
-                StationTypeMenu.Visible = False
-                MenuID = 1
-            Else
-                TerminalStationIndex2 = NextStationIndex - 1
-                TerminalsAdded = 2
-                FinishingMenu.Visible = True
-                StationTypeMenu.Visible = False
-                MenuID = 3
-            End If
-            Dim b As Blip = World.CreateBlip(AddedStations.Last)
-            b.Scale = 1.0
-            b.Color = CType(49, BlipColor)
-            If AddedStationsBlips IsNot Nothing Then
-                AddedStationsBlips.Add(b)
-            Else
-                AddedStationsBlips = New List(Of Blip) From {
-                    b
-                }
-            End If
-            If AllBlips IsNot Nothing Then
-                AllBlips.Add(b)
-            Else
-                AllBlips = New List(Of Blip) From {
-                    b
-                }
+            If IsAddingCustomStation Or selectedStation <> New Vector3(0, 0, 0) Then
+                If TerminalsAdded = 0 Then
+                    ' After the increment, NextStationIndex - 1 is the index of the stop just added.
+                    ' The first terminal returns to the edit menu, and the second goes straight to the
+                    ' finishing menu because the route can then be saved.
+                    TerminalStationIndex1 = NextStationIndex - 1
+                    TerminalsAdded = 1
+                    EditMenu.Visible = True
+                    StationTypeMenu.Visible = False
+                    MenuID = 1
+                Else
+                    TerminalStationIndex2 = NextStationIndex - 1
+                    TerminalsAdded = 2
+                    FinishingMenu.Visible = True
+                    StationTypeMenu.Visible = False
+                    MenuID = 3
+                End If
+                Dim b As Blip = World.CreateBlip(AddedStations.Last)
+                b.Scale = 1.0
+                b.Color = CType(49, BlipColor)
+                If AddedStationsBlips IsNot Nothing Then
+                    AddedStationsBlips.Add(b)
+                Else
+                    AddedStationsBlips = New List(Of Blip) From {
+                        b
+                    }
+                End If
+                If AllBlips IsNot Nothing Then
+                    AllBlips.Add(b)
+                Else
+                    AllBlips = New List(Of Blip) From {
+                        b
+                    }
+                End If
             End If
 
         End If
@@ -518,36 +522,38 @@ Partial Public Class BS_RouteCreator
                 NextCustomStationIndex = NextCustomStationIndex + 1
             End If
 
-            If TerminalsAdded = 0 Then
-                ' The position was added twice, so the first copy (NextStationIndex - 2) is the
-                ' terminal and the second is the first boarding stop. For example, with 3 stops
-                ' already added, the terminal is index 3 and the boarding copy is index 4. Only
-                ' one blip is created for the pair.
-                TerminalStationIndex1 = NextStationIndex - 2
-                TerminalsAdded = 1
-                EditMenu.Visible = True
-                StationTypeMenu.Visible = False
-                MenuID = 1
-            End If
+            If IsAddingCustomStation Or selectedStation2 <> New Vector3(0, 0, 0) Then
+                If TerminalsAdded = 0 Then
+                    ' The position was added twice, so the first copy (NextStationIndex - 2) is the
+                    ' terminal and the second is the first boarding stop. For example, with 3 stops
+                    ' already added, the terminal is index 3 and the boarding copy is index 4. Only
+                    ' one blip is created for the pair.
+                    TerminalStationIndex1 = NextStationIndex - 2
+                    TerminalsAdded = 1
+                    EditMenu.Visible = True
+                    StationTypeMenu.Visible = False
+                    MenuID = 1
+                End If
 
-            Dim b2 As Blip = World.CreateBlip(AddedStations.Last)
-            b2.Scale = 1.0
-            ' Colour 38 is used only for the combined terminal and boarding stop.
-            b2.Color = CType(38, BlipColor)
+                Dim b2 As Blip = World.CreateBlip(AddedStations.Last)
+                b2.Scale = 1.0
+                ' Colour 38 is used only for the combined terminal and boarding stop.
+                b2.Color = CType(38, BlipColor)
 
-            If AddedStationsBlips IsNot Nothing Then
-                AddedStationsBlips.Add(b2)
-            Else
-                AddedStationsBlips = New List(Of Blip) From {
-                    b2
-                }
-            End If
-            If AllBlips IsNot Nothing Then
-                AllBlips.Add(b2)
-            Else
-                AllBlips = New List(Of Blip) From {
-                    b2
-                }
+                If AddedStationsBlips IsNot Nothing Then
+                    AddedStationsBlips.Add(b2)
+                Else
+                    AddedStationsBlips = New List(Of Blip) From {
+                        b2
+                    }
+                End If
+                If AllBlips IsNot Nothing Then
+                    AllBlips.Add(b2)
+                Else
+                    AllBlips = New List(Of Blip) From {
+                        b2
+                    }
+                End If
             End If
 
         End If

@@ -41,6 +41,25 @@ Public Class RuleTests
         Assert.Equal({"~c~Use custom bus model", "~c~Type bus model name"}, Script.FinishingMenu.MenuItems.Take(2).Select(Function(i) i.Text))
     End Sub
 
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub StopTypeChosenAsThePlayerLeavesTheStopAddsNothing(stopType As Integer)
+        StartRoute("Metro Local")
+        AddStop("54 -969 28", "Boarding stop")
+        Play("goto 119 -934 30")
+        Choose("Add current bus stop")
+        For Each unused As Integer In Enumerable.Range(0, stopType)
+            Play("down")
+        Next
+        GTA.Game.Player.Character.Position = New Vector3(131, -934, 30)
+        Play("select")
+        Assert.Equal({New Vector3(54, -969, 28)}, Script.AddedStations)
+        Assert.Single(Script.AddedStationsBlips)
+        Assert.Equal({0, 0}, {Script.TerminalsAdded, Script.TerminalStationIndex1})
+    End Sub
+
     <Fact>
     Public Sub MetroLocalHintShowsOnlyForAFarBoardingStop()
         StartRoute("Metro Local")
