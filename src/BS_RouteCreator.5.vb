@@ -150,13 +150,16 @@ Partial Public Class BS_RouteCreator
             ' NextStationIndex tracks the number of entries in AddedStations, so undo does nothing
             ' on an empty route.
             If NextStationIndex >= 1 Then
-                ' Undoing a new stop also frees its custom slot, so the next new stop reuses that
-                ' number.
-                If InstalledCustomStations.Contains(AddedStations.Last) Then
+                ' Undoing a new stop also frees its custom slot, name and heading, so the next new
+                ' stop reuses that number. The newest slot is freed with the last copy of its stop
+                ' left in the route, as a combined stop holds two.
+                If NextCustomStationIndex > 1 AndAlso AddedStations.Last = Me(NextCustomStationIndex - 1) AndAlso AddedStations.IndexOf(AddedStations.Last) = AddedStations.Count - 1 Then
                     NextCustomStationIndex = NextCustomStationIndex - 1
+                    AddedCustomStationsNames.RemoveAt(AddedCustomStationsNames.Count - 1)
+                    AddedCustomStationsHeadings.RemoveAt(AddedCustomStationsHeadings.Count - 1)
                 End If
 
-                AddedStations.Remove(AddedStations.Last)
+                AddedStations.RemoveAt(AddedStations.Count - 1)
 
                 ' This check runs before NextStationIndex is decremented, so NextStationIndex - 1
                 ' is still the index of the stop just removed. For example, with 5 stops and the

@@ -114,6 +114,23 @@ Public Class JobTests
         Assert.Equal({0, 0, 1}, {Script.TerminalsAdded, Script.TerminalStationIndex1, Script.NextStationIndex})
         Assert.DoesNotContain(before, Function(b) Blip.Exists(b))
         Assert.Equal(69, CInt(Assert.Single(Script.AddedStationsBlips).Color))
+
+        AddStop(TheEmissary2, "Boarding stop")
+        AddStop(PillboxHill1, "Boarding stop")
+        Choose("Undo last bus stop")
+        Assert.Equal({New Vector3(54, -969, 28), New Vector3(119, -934, 30)}, Script.AddedStations)
+
+        ' A new stop frees its slot, name and heading once its last copy is undone.
+        Play("goto 100 -950 29 90")
+        Choose("Add new bus stop")
+        Choose("Terminal and boarding stop", "Corner Stop")
+        Choose("Undo last bus stop")
+        Assert.Equal({2, 1}, {Script.NextCustomStationIndex, Script.AddedCustomStationsNames.Count})
+        Choose("Undo last bus stop")
+        Assert.Equal(2, Script.AddedStations.Count)
+        Assert.Equal(1, Script.NextCustomStationIndex)
+        Assert.Empty(Script.AddedCustomStationsNames)
+        Assert.Empty(Script.AddedCustomStationsHeadings)
     End Sub
 
     <Fact>
