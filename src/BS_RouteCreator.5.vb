@@ -700,7 +700,8 @@ Partial Public Class BS_RouteCreator
                     ' NextCustomStationIndex starts at 1, so a value above 1 means at least one
                     ' new stop was created. Custom stops are matched to their numbered slots only
                     ' by the order they appear in the route: the first custom stop met here uses
-                    ' slot 1, the next uses slot 2, and so on.
+                    ' slot 1, the next uses slot 2, and so on. The two copies of a combined stop
+                    ' share one slot.
                     If NextCustomStationIndex > 1 Then
                         If InstalledCustomStations.Contains(station) Then
 
@@ -708,7 +709,9 @@ Partial Public Class BS_RouteCreator
                             writer.WriteString(StationVariableName(Me(cindex)))
                             writer.WriteEndElement()
 
-                            cindex = cindex + 1
+                            If stationIndex = AddedStations.Count - 1 OrElse AddedStations(stationIndex + 1) <> station Then
+                                cindex = cindex + 1
+                            End If
                         Else
 
                             writer.WriteStartElement("Station")
