@@ -466,24 +466,24 @@ Partial Public Class BS_RouteCreator
         ' This option only takes effect as the first terminal. Once a terminal exists, the
         ' selection is ignored.
         If item.Text = "Terminal and boarding stop" And TerminalsAdded = 0 Then
-            Dim selectedStation2 As Vector3 = New Vector3(0, 0, 0)
+            Dim selectedStation As Vector3 = New Vector3(0, 0, 0)
             If Not IsAddingCustomStation Then
                 If NearbyStations IsNot Nothing Then
                     For Each nearStation As Vector3 In NearbyStations
                         Dim myPos As Vector3 = Game.Player.Character.Position
                         If myPos.DistanceTo(nearStation) <= CurrentStationRadius Then
-                            selectedStation2 = nearStation
+                            selectedStation = nearStation
                         End If
                     Next
                     HintsHandler(3)
-                    If selectedStation2 <> New Vector3(0, 0, 0) Then
+                    If selectedStation <> New Vector3(0, 0, 0) Then
 
                         If AddedStations IsNot Nothing Then
-                            AddedStations.Add(selectedStation2)
-                            AddedStations.Add(selectedStation2)
+                            AddedStations.Add(selectedStation)
+                            AddedStations.Add(selectedStation)
                         Else
                             AddedStations = New List(Of Vector3) From {
-                                selectedStation2, selectedStation2
+                                selectedStation, selectedStation
                             }
                         End If
 
@@ -525,7 +525,7 @@ Partial Public Class BS_RouteCreator
                 NextCustomStationIndex = NextCustomStationIndex + 1
             End If
 
-            If IsAddingCustomStation Or selectedStation2 <> New Vector3(0, 0, 0) Then
+            If IsAddingCustomStation Or selectedStation <> New Vector3(0, 0, 0) Then
                 If TerminalsAdded = 0 Then
                     ' The position was added twice, so the first copy (NextStationIndex - 2) is the
                     ' terminal and the second is the first boarding stop. For example, with 3 stops
@@ -538,23 +538,23 @@ Partial Public Class BS_RouteCreator
                     MenuID = 1
                 End If
 
-                Dim b2 As Blip = World.CreateBlip(AddedStations.Last)
-                b2.Scale = 1.0
+                Dim b As Blip = World.CreateBlip(AddedStations.Last)
+                b.Scale = 1.0
                 ' Colour 38 is used only for the combined terminal and boarding stop.
-                b2.Color = CType(38, BlipColor)
+                b.Color = CType(38, BlipColor)
 
                 If AddedStationsBlips IsNot Nothing Then
-                    AddedStationsBlips.Add(b2)
+                    AddedStationsBlips.Add(b)
                 Else
                     AddedStationsBlips = New List(Of Blip) From {
-                        b2
+                        b
                     }
                 End If
                 If AllBlips IsNot Nothing Then
-                    AllBlips.Add(b2)
+                    AllBlips.Add(b)
                 Else
                     AllBlips = New List(Of Blip) From {
-                        b2
+                        b
                     }
                 End If
             End If
@@ -775,12 +775,12 @@ Partial Public Class BS_RouteCreator
             CustomLCDID = item.Items(index).ToString()
         End If
     End Sub
-    Private Sub OnCheckboxChangeHandler(ByVal sender As UIMenu, ByVal item As UIMenuCheckboxItem, ByVal checked_ As Boolean)
+    Private Sub OnCheckboxChangeHandler(ByVal sender As UIMenu, ByVal item As UIMenuCheckboxItem, ByVal checked As Boolean)
         ' Checking this box resets the model name to "bus". The finishing menu is then rebuilt so
         ' that its items match the new state, with short waits between the steps.
         If item.Text = "Use custom bus model" Then
-            IsCustomBusModel = checked_
-            If checked_ Then
+            IsCustomBusModel = checked
+            If checked Then
                 BusModel = "bus"
             End If
             Wait(30)
@@ -793,15 +793,15 @@ Partial Public Class BS_RouteCreator
         If item.Text = "Automatically set line number" Then
             ' The checkbox means automatic, so the custom flag is its inverse. Turning automatic
             ' off seeds LineString with the derived number, so editing starts from that value.
-            IsCustomLineString = Not checked_
-            If Not checked_ Then
+            IsCustomLineString = Not checked
+            If Not checked Then
                 LineString = line
             End If
         End If
 
 
         If item.Text = "Custom LCD sign" Then
-            IsCustomLCD = checked_
+            IsCustomLCD = checked
         End If
 
     End Sub

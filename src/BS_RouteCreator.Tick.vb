@@ -55,8 +55,8 @@ Partial Public Class BS_RouteCreator
         If InEditMode = True Then
             Dim PlayerIsNearByStation As Boolean = False
             If NearbyStations IsNot Nothing Then
-                For Each Stop1 As Vector3 In NearbyStations
-                    If Game.Player.Character.Position.DistanceTo(Stop1) <= CurrentStationRadius Then
+                For Each NearbyStation As Vector3 In NearbyStations
+                    If Game.Player.Character.Position.DistanceTo(NearbyStation) <= CurrentStationRadius Then
                         PlayerIsNearByStation = True
                     End If
                 Next
@@ -478,11 +478,11 @@ Partial Public Class BS_RouteCreator
     ''' Runs when the script is aborted. It removes every blip still on the map so none stay behind
     ''' after the script stops.
     ''' </summary>
-    Public Sub ScriptException(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Aborted
+    Public Sub ScriptAborted(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Aborted
         If AllBlips IsNot Nothing Then
-            For Each Blips As Blip In AllBlips
-                If Blip.Exists(Blips) Then
-                    Blips.Remove()
+            For Each oldBlip As Blip In AllBlips
+                If Blip.Exists(oldBlip) Then
+                    oldBlip.Remove()
                 End If
             Next
         End If
