@@ -45,8 +45,7 @@ Partial Public Class BS_RouteCreator
                 InEditMode = True
                 MenuID = 1
                 LineType = 1
-                ' CustomLCDID is a String, so this stores "1", the same default WipeUp sets.
-                CustomLCDID = 1
+                CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
             Else
@@ -72,7 +71,7 @@ Partial Public Class BS_RouteCreator
                 InEditMode = True
                 MenuID = 1
                 LineType = 2
-                CustomLCDID = 1
+                CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
             Else
@@ -97,7 +96,7 @@ Partial Public Class BS_RouteCreator
                 InEditMode = True
                 MenuID = 1
                 LineType = 3
-                CustomLCDID = 1
+                CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
             Else
@@ -123,7 +122,7 @@ Partial Public Class BS_RouteCreator
                 InEditMode = True
                 MenuID = 1
                 LineType = 4
-                CustomLCDID = 1
+                CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
             Else
@@ -267,10 +266,9 @@ Partial Public Class BS_RouteCreator
             If Not IsAddingCustomStation Then
                 If NearbyStations IsNot Nothing Then
                     For Each nearStation As Vector3 In NearbyStations
-                        Dim myPos As Vector3 = Game.Player.Character.Position
                         ' The loop keeps the last nearby station within CurrentStationRadius, not
                         ' the nearest one.
-                        If myPos.DistanceTo(nearStation) <= CurrentStationRadius Then
+                        If Game.Player.Character.Position.DistanceTo(nearStation) <= CurrentStationRadius Then
                             selectedStation = nearStation
                         End If
                     Next
@@ -292,7 +290,6 @@ Partial Public Class BS_RouteCreator
                 End If
             Else
                 Dim CurrentStationName As String = Game.GetUserInput("Bus stop name", 65535)
-                Dim CanceledStationName As Boolean = False
 
                 HintsHandler(1)
                 ' New stops are stored at the current player position, and their heading is taken
@@ -372,8 +369,7 @@ Partial Public Class BS_RouteCreator
             If Not IsAddingCustomStation Then
                 If NearbyStations IsNot Nothing Then
                     For Each nearStation As Vector3 In NearbyStations
-                        Dim myPos As Vector3 = Game.Player.Character.Position
-                        If myPos.DistanceTo(nearStation) <= CurrentStationRadius Then
+                        If Game.Player.Character.Position.DistanceTo(nearStation) <= CurrentStationRadius Then
                             selectedStation = nearStation
                         End If
                     Next
@@ -393,7 +389,6 @@ Partial Public Class BS_RouteCreator
                 End If
             Else
                 Dim CurrentStationName As String = Game.GetUserInput("Bus stop name", 65535)
-                Dim CanceledStationName As Boolean = False
 
                 HintsHandler(2)
                 Me(NextCustomStationIndex) = Game.Player.Character.Position
@@ -470,8 +465,7 @@ Partial Public Class BS_RouteCreator
             If Not IsAddingCustomStation Then
                 If NearbyStations IsNot Nothing Then
                     For Each nearStation As Vector3 In NearbyStations
-                        Dim myPos As Vector3 = Game.Player.Character.Position
-                        If myPos.DistanceTo(nearStation) <= CurrentStationRadius Then
+                        If Game.Player.Character.Position.DistanceTo(nearStation) <= CurrentStationRadius Then
                             selectedStation = nearStation
                         End If
                     Next
@@ -492,7 +486,6 @@ Partial Public Class BS_RouteCreator
                 End If
             Else
                 Dim CurrentStationName As String = Game.GetUserInput("Bus stop name", 65535)
-                Dim CanceledStationName As Boolean = False
 
                 HintsHandler(3)
                 Me(NextCustomStationIndex) = Game.Player.Character.Position
@@ -564,13 +557,11 @@ Partial Public Class BS_RouteCreator
         If item.Text = "Type bus model name" Then
             ' The current model name is offered as the starting text, with input limited to 30
             ' characters.
-            Dim bus As String = Game.GetUserInput(BusModel, 30)
-            BusModel = bus
+            BusModel = Game.GetUserInput(BusModel, 30)
         End If
 
         If item.Text = "Type line number" Then
-            Dim nline As String = Game.GetUserInput(LineString, 6)
-            LineString = nline
+            LineString = Game.GetUserInput(LineString, 6)
         End If
 
         If item.Text = "Confirm" Then
@@ -623,7 +614,7 @@ Partial Public Class BS_RouteCreator
             writer.WriteEndElement()
 
             writer.WriteStartElement("BusModel")
-            writer.WriteString(BusModel.ToString)
+            writer.WriteString(BusModel)
             writer.WriteEndElement()
 
             writer.WriteStartElement("IsCustomLCD")
@@ -631,7 +622,7 @@ Partial Public Class BS_RouteCreator
             writer.WriteEndElement()
 
             writer.WriteStartElement("CustomLCDID")
-            writer.WriteString(CustomLCDID.ToString)
+            writer.WriteString(CustomLCDID)
             writer.WriteEndElement()
 
             writer.WriteStartElement("Description")

@@ -233,8 +233,7 @@ Partial Public Class BS_RouteCreator
             If LineType <> 4 Then
                 If NearbyStations IsNot Nothing Then
                     For Each Station As Vector3 In NearbyStations
-                        Dim playerposition As Vector3 = Game.Player.Character.Position
-                        If playerposition.DistanceTo(Station) <= CurrentStationRadius Then
+                        If Game.Player.Character.Position.DistanceTo(Station) <= CurrentStationRadius Then
                             ' A second panel is drawn to the right of the main one, once for each
                             ' nearby stop inside CurrentStationRadius. Overlapping stops draw it
                             ' again.
