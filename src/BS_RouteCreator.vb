@@ -505,16 +505,9 @@ Partial Public Class BS_RouteCreator
     }
 
     Public settingsloaded As Boolean = False
-    ''' <summary>
-    ''' Declared without "As". Type inference does not apply to fields, so this is Object rather
-    ''' than String, and operations on it are late-bound.
-    ''' </summary>
-    Public GameDirectory = ""
+    Public GameDirectory As String = ""
 
-    ''' <summary>
-    ''' Also declared without "As", so this is Object holding a Boolean.
-    ''' </summary>
-    Public PlayerWasOnFoot = True
+    Public PlayerWasOnFoot As Boolean = True
 
     Public InEditMode As Boolean = False
 
