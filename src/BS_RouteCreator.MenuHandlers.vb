@@ -48,8 +48,6 @@ Partial Public Class BS_RouteCreator
                 CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
-            Else
-
             End If
         End If
 
@@ -74,8 +72,6 @@ Partial Public Class BS_RouteCreator
                 CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
-            Else
-
             End If
         End If
 
@@ -99,8 +95,6 @@ Partial Public Class BS_RouteCreator
                 CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
-            Else
-
             End If
         End If
 
@@ -125,8 +119,6 @@ Partial Public Class BS_RouteCreator
                 CustomLCDID = "1"
                 FinishingMenu.Clear()
                 AddMenuItemsFinish()
-            Else
-
             End If
         End If
 

@@ -63,41 +63,41 @@ Partial Public Class BS_RouteCreator
             End If
             If PlayerIsNearByStation = True And NextStationIndex <= 50 And TerminalsAdded < 2 Then
                 If EditMenu.MenuItems(0).Text <> "Add current bus stop" Then
-                    EditMenu.MenuItems(0).Text = ("Add current bus stop")
+                    EditMenu.MenuItems(0).Text = "Add current bus stop"
                 End If
             Else
                 If EditMenu.MenuItems(0).Text <> "~c~Add current bus stop" Then
-                    EditMenu.MenuItems(0).Text = ("~c~Add current bus stop")
+                    EditMenu.MenuItems(0).Text = "~c~Add current bus stop"
                 End If
             End If
 
             If NextStationIndex <= 50 And TerminalsAdded < 2 Then
                 If EditMenu.MenuItems(1).Text <> "Add new bus stop" Then
-                    EditMenu.MenuItems(1).Text = ("Add new bus stop")
+                    EditMenu.MenuItems(1).Text = "Add new bus stop"
                 End If
             Else
                 If EditMenu.MenuItems(1).Text <> "~c~Add new bus stop" Then
-                    EditMenu.MenuItems(1).Text = ("~c~Add new bus stop")
+                    EditMenu.MenuItems(1).Text = "~c~Add new bus stop"
                 End If
             End If
 
             If NextStationIndex > 0 Then
                 If EditMenu.MenuItems(2).Text <> "Undo last bus stop" Then
-                    EditMenu.MenuItems(2).Text = ("Undo last bus stop")
+                    EditMenu.MenuItems(2).Text = "Undo last bus stop"
                 End If
             Else
                 If EditMenu.MenuItems(2).Text <> "~c~Undo last bus stop" Then
-                    EditMenu.MenuItems(2).Text = ("~c~Undo last bus stop")
+                    EditMenu.MenuItems(2).Text = "~c~Undo last bus stop"
                 End If
             End If
 
             If TerminalsAdded = 2 Then
                 If EditMenu.MenuItems(3).Text <> "Finish editing" Then
-                    EditMenu.MenuItems(3).Text = ("Finish editing")
+                    EditMenu.MenuItems(3).Text = "Finish editing"
                 End If
             Else
                 If EditMenu.MenuItems(3).Text <> "~c~Finish editing" Then
-                    EditMenu.MenuItems(3).Text = ("~c~Finish editing")
+                    EditMenu.MenuItems(3).Text = "~c~Finish editing"
                 End If
             End If
 
@@ -107,15 +107,15 @@ Partial Public Class BS_RouteCreator
             ' custom-position branch below only checks for at most 50.
             If PlayerIsNearByStation = True And IsAddingCustomStation = False And (TerminalsAdded = 0 And NextStationIndex < 25 Or (TerminalsAdded = 1 And NextStationIndex < 50)) Then
                 If StationTypeMenu.MenuItems(0).Text <> "Boarding stop" Then
-                    StationTypeMenu.MenuItems(0).Text = ("Boarding stop")
+                    StationTypeMenu.MenuItems(0).Text = "Boarding stop"
                 End If
             ElseIf NextStationIndex <= 50 And IsAddingCustomStation = True And TerminalsAdded < 2 Then
                 If StationTypeMenu.MenuItems(0).Text <> "Boarding stop" Then
-                    StationTypeMenu.MenuItems(0).Text = ("Boarding stop")
+                    StationTypeMenu.MenuItems(0).Text = "Boarding stop"
                 End If
             Else
                 If StationTypeMenu.MenuItems(0).Text <> "~c~Boarding stop" Then
-                    StationTypeMenu.MenuItems(0).Text = ("~c~Boarding stop")
+                    StationTypeMenu.MenuItems(0).Text = "~c~Boarding stop"
                 End If
             End If
 
@@ -123,15 +123,15 @@ Partial Public Class BS_RouteCreator
             ' terminal. Once two terminals exist, this and every add option stay greyed.
             If PlayerIsNearByStation = True And IsAddingCustomStation = False And NextStationIndex > 0 And TerminalsAdded < 2 And NextStationIndex <= 50 Then
                 If StationTypeMenu.MenuItems(1).Text <> "Terminal stop" Then
-                    StationTypeMenu.MenuItems(1).Text = ("Terminal stop")
+                    StationTypeMenu.MenuItems(1).Text = "Terminal stop"
                 End If
             ElseIf NextStationIndex <= 50 And IsAddingCustomStation = True And TerminalsAdded < 2 And NextStationIndex > 0 Then
                 If StationTypeMenu.MenuItems(1).Text <> "Terminal stop" Then
-                    StationTypeMenu.MenuItems(1).Text = ("Terminal stop")
+                    StationTypeMenu.MenuItems(1).Text = "Terminal stop"
                 End If
             Else
                 If StationTypeMenu.MenuItems(1).Text <> "~c~Terminal stop" Then
-                    StationTypeMenu.MenuItems(1).Text = ("~c~Terminal stop")
+                    StationTypeMenu.MenuItems(1).Text = "~c~Terminal stop"
                 End If
             End If
 
@@ -139,15 +139,15 @@ Partial Public Class BS_RouteCreator
             ' 49. That is one below the limit used for a plain terminal.
             If PlayerIsNearByStation = True And IsAddingCustomStation = False And NextStationIndex > 0 And TerminalsAdded = 0 And NextStationIndex <= 49 Then
                 If StationTypeMenu.MenuItems(2).Text <> "Terminal and boarding stop" Then
-                    StationTypeMenu.MenuItems(2).Text = ("Terminal and boarding stop")
+                    StationTypeMenu.MenuItems(2).Text = "Terminal and boarding stop"
                 End If
             ElseIf NextStationIndex <= 49 And IsAddingCustomStation = True And TerminalsAdded = 0 And NextStationIndex > 0 Then
                 If StationTypeMenu.MenuItems(2).Text <> "Terminal and boarding stop" Then
-                    StationTypeMenu.MenuItems(2).Text = ("Terminal and boarding stop")
+                    StationTypeMenu.MenuItems(2).Text = "Terminal and boarding stop"
                 End If
             Else
                 If StationTypeMenu.MenuItems(2).Text <> "~c~Terminal and boarding stop" Then
-                    StationTypeMenu.MenuItems(2).Text = ("~c~Terminal and boarding stop")
+                    StationTypeMenu.MenuItems(2).Text = "~c~Terminal and boarding stop"
                 End If
             End If
 
@@ -155,14 +155,14 @@ Partial Public Class BS_RouteCreator
             ' run before the block below, so the name item is greyed in the same tick.
             If LineType <> 4 Then
                 If FinishingMenu.MenuItems(0).Text <> "Use custom bus model" Then
-                    FinishingMenu.MenuItems(0).Text = ("Use custom bus model")
+                    FinishingMenu.MenuItems(0).Text = "Use custom bus model"
                 End If
             Else
                 If FinishingMenu.MenuItems(0).Text <> "~c~Use custom bus model" Then
-                    FinishingMenu.MenuItems(0).Text = ("~c~Use custom bus model")
+                    FinishingMenu.MenuItems(0).Text = "~c~Use custom bus model"
                 End If
                 If FinishingMenu.MenuItems(1).Text <> "~c~Type bus model name" Then
-                    FinishingMenu.MenuItems(1).Text = ("~c~Type bus model name")
+                    FinishingMenu.MenuItems(1).Text = "~c~Type bus model name"
                 End If
                 If IsCustomBusModel = True Then
                     IsCustomBusModel = False
@@ -171,52 +171,52 @@ Partial Public Class BS_RouteCreator
 
             If IsCustomBusModel = True Then
                 If FinishingMenu.MenuItems(1).Text <> "Type bus model name" Then
-                    FinishingMenu.MenuItems(1).Text = ("Type bus model name")
+                    FinishingMenu.MenuItems(1).Text = "Type bus model name"
                 End If
                 If FinishingMenu.MenuItems(4).Text <> "Custom LCD sign" Then
-                    FinishingMenu.MenuItems(4).Text = ("Custom LCD sign")
+                    FinishingMenu.MenuItems(4).Text = "Custom LCD sign"
                 End If
             Else
                 If FinishingMenu.MenuItems(1).Text <> "~c~Type bus model name" Then
-                    FinishingMenu.MenuItems(1).Text = ("~c~Type bus model name")
+                    FinishingMenu.MenuItems(1).Text = "~c~Type bus model name"
                 End If
                 ' Route type 1 without a custom model greys the LCD items and clears IsCustomLCD.
                 ' The check on IsCustomLCD further down therefore sees the cleared value in the
                 ' same tick.
                 If LineType = 1 Then
                     If FinishingMenu.MenuItems(4).Text <> "~c~Custom LCD sign" Then
-                        FinishingMenu.MenuItems(4).Text = ("~c~Custom LCD sign")
+                        FinishingMenu.MenuItems(4).Text = "~c~Custom LCD sign"
                     End If
                     If FinishingMenu.MenuItems(5).Text <> "~c~Texture ID" Then
-                        FinishingMenu.MenuItems(5).Text = ("~c~Texture ID")
+                        FinishingMenu.MenuItems(5).Text = "~c~Texture ID"
                     End If
                     If IsCustomLCD = True Then
                         IsCustomLCD = False
                     End If
                 Else
                     If FinishingMenu.MenuItems(4).Text <> "Custom LCD sign" Then
-                        FinishingMenu.MenuItems(4).Text = ("Custom LCD sign")
+                        FinishingMenu.MenuItems(4).Text = "Custom LCD sign"
                     End If
                 End If
             End If
 
             If IsCustomLCD = True Then
                 If FinishingMenu.MenuItems(5).Text <> "Texture ID" Then
-                    FinishingMenu.MenuItems(5).Text = ("Texture ID")
+                    FinishingMenu.MenuItems(5).Text = "Texture ID"
                 End If
             Else
                 If FinishingMenu.MenuItems(5).Text <> "~c~Texture ID" Then
-                    FinishingMenu.MenuItems(5).Text = ("~c~Texture ID")
+                    FinishingMenu.MenuItems(5).Text = "~c~Texture ID"
                 End If
             End If
 
             If IsCustomLineString = True Then
                 If FinishingMenu.MenuItems(3).Text <> "Type line number" Then
-                    FinishingMenu.MenuItems(3).Text = ("Type line number")
+                    FinishingMenu.MenuItems(3).Text = "Type line number"
                 End If
             Else
                 If FinishingMenu.MenuItems(3).Text <> "~c~Type line number" Then
-                    FinishingMenu.MenuItems(3).Text = ("~c~Type line number")
+                    FinishingMenu.MenuItems(3).Text = "~c~Type line number"
                 End If
             End If
         End If
