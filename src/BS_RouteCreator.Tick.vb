@@ -239,7 +239,7 @@ Partial Public Class BS_RouteCreator
                             ' again.
                             Rect = New UIRectangle(New Point(UIX + 200, UIY), New Size(200, 133), Color.FromArgb(150, 0, 0, 0))
                             Rect.Draw()
-                            UI.DrawTexture(".\\scripts\\LosSantosBusService2\\Images\\LST_Logo.png", 0, 1, 100, New Point(UIX + 280, UIY + 13), New Size(40, 40))
+                            UI.DrawTexture(".\scripts\LosSantosBusService2\Images\LST_Logo.png", 0, 1, 100, New Point(UIX + 280, UIY + 13), New Size(40, 40))
                             Text = New UIText("Current bus stop:", New Point(UIX + 300, UIY + 66), 0.4, Color.FromArgb(255, 255, 255, 255), Font.ChaletComprimeCologne, True)
                             Text.Draw()
                             Text = New UIText(StationName(Station), New Point(UIX + 300, UIY + 90), 0.6, Color.FromArgb(255, 255, 255, 255), Font.ChaletComprimeCologne, True)

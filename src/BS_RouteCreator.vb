@@ -17,19 +17,17 @@ Partial Public Class BS_RouteCreator
         ' Every menu is added to this pool so that one pool can process and draw all of them
         ' together.
         Me._menuPool = New MenuPool() 'new menupool instance
-        ' VB has no escape sequences, so "\\" is two literal backslashes in the path. Windows
-        ' treats the doubled separator as one.
-        Me.MainMenu = New UIMenu("", "Route Creator. Choose bus line type:", New Point(0, 0), "scripts\\LosSantosBusService2\\Images\\Banner_Route_Creator.png") 'create the main menu pointing up top (with banner)
+        Me.MainMenu = New UIMenu("", "Route Creator. Choose bus line type:", New Point(0, 0), "scripts\LosSantosBusService2\Images\Banner_Route_Creator.png") 'create the main menu pointing up top (with banner)
         _menuPool.Add(MainMenu)
         ' The other four menus share the same banner file. They are shifted 15 pixels up from the
         ' main menu's (0, 0) offset, and each has its own horizontal offset.
-        Me.EditMenu = New UIMenu("", "Route Creator", New Point(0, -15), "scripts\\LosSantosBusService2\\Images\\NoBanner.png")
+        Me.EditMenu = New UIMenu("", "Route Creator", New Point(0, -15), "scripts\LosSantosBusService2\Images\NoBanner.png")
         _menuPool.Add(EditMenu)
-        Me.StationTypeMenu = New UIMenu("", "Select bus stop type:", New Point(100, -15), "scripts\\LosSantosBusService2\\Images\\NoBanner.png")
+        Me.StationTypeMenu = New UIMenu("", "Select bus stop type:", New Point(100, -15), "scripts\LosSantosBusService2\Images\NoBanner.png")
         _menuPool.Add(StationTypeMenu)
-        Me.FinishingMenu = New UIMenu("", "Finish editing:", New Point(320, -15), "scripts\\LosSantosBusService2\\Images\\NoBanner.png")
+        Me.FinishingMenu = New UIMenu("", "Finish editing:", New Point(320, -15), "scripts\LosSantosBusService2\Images\NoBanner.png")
         _menuPool.Add(FinishingMenu)
-        Me.CancelingMenu = New UIMenu("", "Are you sure you want to cancel? ", New Point(150, -15), "scripts\\LosSantosBusService2\\Images\\NoBanner.png")
+        Me.CancelingMenu = New UIMenu("", "Are you sure you want to cancel? ", New Point(150, -15), "scripts\LosSantosBusService2\Images\NoBanner.png")
         _menuPool.Add(CancelingMenu)
         ' This runs only after all five menu fields are assigned and pooled, so item building
         ' never meets a menu that is still Nothing.
